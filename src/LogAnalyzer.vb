@@ -1,0 +1,11 @@
+Namespace Global.IISLogs
+    ' Counts the requests (lines not starting with #) of each IIS log here.
+    Public Class LogAnalyzer
+        Public Sub runProcessing()
+            For Each logFile In Directory.GetFiles(Directory.GetCurrentDirectory(), "*.log")
+                Dim requests = File.ReadLines(logFile).Count(Function(line) Not line.StartsWith("#"))
+                TrialLicense.createLogFile(Path.GetFileName(logFile) & ": " & requests & " requests")
+            Next
+        End Sub
+    End Class
+End Namespace
