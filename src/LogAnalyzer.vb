@@ -1,5 +1,4 @@
 Namespace Global.IISLogs
-    ' Counts the requests (lines not starting with #) of each IIS log here.
     Public Class LogAnalyzer
         Public Sub runProcessing()
             For Each logFile In Directory.GetFiles(Directory.GetCurrentDirectory(), "*.log")

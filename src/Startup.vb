@@ -16,7 +16,6 @@ Module Startup
         days = IISLogs.TrialLicense.checkTrialStatus()
         ' Zero still runs; only a negative result takes the expired branch.
         If days >= 0 Then
-            ' Failures from logging or processing are swallowed, so Main always exits normally.
             Try
                 ' A result of exactly 36500 skips the trial notice; any other non-negative count
                 ' is logged before processing.
@@ -25,6 +24,8 @@ Module Startup
                 End If
                 o.runProcessing()
             Catch ex As Exception
+                Environment.ExitCode = 1
+                IISLogs.TrialLicense.createLogFile("IISLogs failed: " & ex.Message)
             End Try
         Else
             Try

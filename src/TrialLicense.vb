@@ -1,5 +1,4 @@
 Namespace Global.IISLogs
-    ' A 30-day trial from the first run's date, kept in IISLogs.trial.
     Public Class TrialLicense
         Public Shared Function checkTrialStatus() As Integer
             Dim trialFile = Path.Combine(AppContext.BaseDirectory, "IISLogs.trial")

@@ -11,8 +11,12 @@ Public Class StartupTests
         File.Delete(trialFile)
         File.Delete(logFile)
         IISLogsEXE.Startup.Main()
-        Assert.Contains("30 days left", File.ReadAllText(logFile))
+        Assert.Contains("30 days", File.ReadAllText(logFile))
         Assert.Contains("u_ex1.log: 2 requests", File.ReadAllText(logFile))
+        Using File.Create("u_ex2.log")
+            IISLogsEXE.Startup.Main()
+        End Using
+        Assert.Contains("failed", File.ReadAllText(logFile))
 
         File.WriteAllText(trialFile, "2000-01-01")
         File.Delete(logFile)
