@@ -1,7 +1,7 @@
 Namespace Global.IISLogs
     Public Class LogAnalyzer
         Public Sub runProcessing()
-            For Each logFile In Directory.GetFiles(Directory.GetCurrentDirectory(), "*.log")
+            For Each logFile In Directory.GetFiles(".", "*.log")
                 Dim requests = File.ReadLines(logFile).Count(Function(line) Not line.StartsWith("#"))
                 TrialLicense.createLogFile(Path.GetFileName(logFile) & ": " & requests & " requests")
             Next
