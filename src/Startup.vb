@@ -10,7 +10,7 @@ Module Startup
     <STAThread()> _
     Sub Main()
 
-        Dim o As New IISLogs.LogAnalyzer
+        Dim analyzer As New IISLogs.LogAnalyzer
         Dim i As New IISLogs.TrialLicense
         Dim days As Integer
         days = IISLogs.TrialLicense.checkTrialStatus()
@@ -22,7 +22,7 @@ Module Startup
                 If days <> 36500 Then
                     IISLogs.TrialLicense.createLogFile("IISLogs is ok to run, there is " & CStr(days) & " days left on the IISlogs trial version.  If you find IISLogs useful, please visit http://www.logtool.example and purchase a full version copy.")
                 End If
-                o.runProcessing()
+                analyzer.runProcessing()
             Catch ex As Exception
                 Environment.ExitCode = 1
                 IISLogs.TrialLicense.createLogFile("IISLogs failed: " & ex.Message)
